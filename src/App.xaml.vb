@@ -39,7 +39,7 @@ Partial Public Class App
             Dim errorMsg As String = e.ExceptionObject.Message + e.ExceptionObject.StackTrace
             ' Double quotes become single quotes and line breaks become "\n" so the text can sit
             ' inside the double-quoted JavaScript string below.
-            errorMsg = errorMsg.Replace(""""c, "'"c).Replace(vbCrLf, "\n")
+            errorMsg = errorMsg.Replace(""""c, "'"c).Replace(Environment.NewLine, "\n")
 
             HtmlPage.Window.Eval("throw new Error(""Unhandled Error in Silverlight Application " + errorMsg + """);")
         Catch ex As Exception
