@@ -27,9 +27,9 @@ Partial Public Class MainPage
 
     Private Function GetCountries() As List(Of Country)
         Dim Countries As New List(Of Country)()
-        Countries.Add(New Country(1, InlineAssignHelper(Name, "Spain")))
-        Countries.Add(New Country(2, InlineAssignHelper(Name, "Germany")))
-        Countries.Add(New Country(3, InlineAssignHelper(Me.Name, "France")))
+        Countries.Add(New Country(1, "Spain"))
+        Countries.Add(New Country(2, "Germany"))
+        Countries.Add(New Country(3, "France"))
 
         Return Countries
     End Function

@@ -14,6 +14,7 @@ Hans | Germany
 Pierre | France
 [Asian countries]
 ", Page())
+        Assert.Null(New multiColumnCombo_SL.MainPage().Name)
     End Sub
 
     <Fact>
