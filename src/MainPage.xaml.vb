@@ -48,15 +48,6 @@ Partial Public Class MainPage
         ' the new list.
         DirectCast(Me.RadGridView1.Columns(1), GridViewComboBoxColumn).ItemsSource = GetCountries2()
     End Sub
-
-    ''' <summary>
-    ''' Assigns through the ByRef target and returns the same value, so an assignment can be used
-    ''' inside an expression.
-    ''' </summary>
-    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-        target = value
-        Return value
-    End Function
 End Class
 
 ''' <summary>
