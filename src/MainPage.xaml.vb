@@ -34,7 +34,7 @@ Partial Public Class MainPage
         Return Countries
     End Function
 
-    Private Function GetCountries2() As List(Of Country)
+    Private Function GetAsianCountries() As List(Of Country)
         Dim Countries As New List(Of Country)()
         Countries.Add(New Country(1, "Japan"))
         Countries.Add(New Country(2, "China"))
@@ -46,7 +46,7 @@ Partial Public Class MainPage
 
         ' Each person's CountryID is kept, so every row now shows the country with the same ID in
         ' the new list.
-        DirectCast(Me.RadGridView1.Columns(1), GridViewComboBoxColumn).ItemsSource = GetCountries2()
+        DirectCast(Me.RadGridView1.Columns(1), GridViewComboBoxColumn).ItemsSource = GetAsianCountries()
     End Sub
 End Class
 
