@@ -105,7 +105,7 @@ Public Class Person
         End Get
         Set(ByVal value As Integer)
             ' Raising the event only on a real change avoids needless updates of the bound cells.
-            If Not (Me.m_countryID = value) Then
+            If Me.m_countryID <> value Then
                 Me.m_countryID = value
                 OnPropertyChanged("CountryID")
             End If
